@@ -122,6 +122,7 @@ Public Class Form1
             '检查网络连接，网络不可用直接退出
             Dim wbREQ As WebRequest = WebRequest.Create("http://www.baidu.com")
             Dim wbRES As WebResponse = wbREQ.GetResponse()
+            wbRES.Close()
         Catch ex As Exception
             MessageBox.Show("请检查您的网络连接")
             Application.Exit()
@@ -224,7 +225,7 @@ Public Class Form1
 
                         If bCelOrMusician(linkIndex) = False Then
                             If bOnline(linkIndex) = False Then
-                                gP.GetPhotoListDB(strAlbumLink.Item(linkIndex)) '获取所有大图链接
+                                gP.GetPhotoListAlbum(strAlbumLink.Item(linkIndex)) '获取所有大图链接
                                 SetText("第" & linkIndex + 1 & "个链接,下载中...")
                                 photos = gP.phList
                                 strAlbumName = gP.strAlbumName
@@ -420,8 +421,8 @@ Public Class Form1
                         strPlHtml = ""
                         If bSaveInOneFolder = False Then
                             For r = 0 To count - 1
-                                strPlHtml = strPlHtml & "<b>" & (r + 1) & ".jpg" & _
-                                    "</b>" & vbNewLine & "<br>" & vbNewLine & "<img src=""" & (r + 1) & ".jpg" & _
+                                strPlHtml = strPlHtml & "<b>" & (r + 1) & "." & pins(r).type & _
+                                    "</b>" & vbNewLine & "<br>" & vbNewLine & "<img src=""" & (r + 1) & "." & pins(r).type & _
                                         """/>" & vbNewLine & "<br>" & vbNewLine & pins(r).raw_text & vbNewLine & "<br>" & vbNewLine & "<br>" & vbNewLine
                             Next
                             strHtml = strHtml1 & strAlbumName & strHtml2 & strPlHtml & strHtml3
@@ -432,8 +433,8 @@ Public Class Form1
                             End Using
                         Else
                             For r = 0 To count - 1
-                                strPlHtml = strPlHtml & "<b>" & strAlbumName & (r + 1) & ".jpg" & _
-                                    "</b>" & vbNewLine & "<br>" & vbNewLine & "<img src=""" & strAlbumName & (r + 1) & ".jpg" & _
+                                strPlHtml = strPlHtml & "<b>" & strAlbumName & (r + 1) & "." & pins(r).type & _
+                                    "</b>" & vbNewLine & "<br>" & vbNewLine & "<img src=""" & strAlbumName & (r + 1) & "." & pins(r).type & _
                                         """/>" & vbNewLine & "<br>" & vbNewLine & pins(r).raw_text & vbNewLine & "<br>" & vbNewLine & "<br>" & vbNewLine
                             Next
                             strHtml = strHtml1 & strAlbumName & strHtml2 & strPlHtml & strHtml3
@@ -1159,6 +1160,7 @@ Public Class Form1
         Try
             Dim wbREQ As WebRequest = WebRequest.Create(url)
             Dim wbRES As WebResponse = wbREQ.GetResponse()
+            wbRES.Close()
         Catch ex As Exception
             '凡是能进入Catch的，就不代表url正确
             Return False
@@ -1189,7 +1191,7 @@ Public Class Form1
     Private Sub llActivate_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
         Try
             Using gMac As New GetMachineCode
-                dlgActivate.tbSerialNo.Text = gMac.GetMotherBoardID()
+                dlgActivate.tbSerialNo.Text = gMac.GetMachineCode()
             End Using
             dlgActivate.StartPosition = FormStartPosition.CenterParent
             dlgActivate.ShowDialog()

@@ -1,0 +1,162 @@
+Imports System.Text
+
+Public Class DownloadTests
+    Private Shared ReadOnly Gb As Encoding = Encoding.GetEncoding("gb2312")
+
+    ''' <summary>The link list the download leaves in the save folder, renamed with the time.</summary>
+    Private Shared Function LinkList(ByVal save As String) As String
+        Return File.ReadAllText(Directory.GetFiles(save, "下载链接*.txt").Single, Gb)
+    End Function
+
+    <Fact>
+    Public Sub DoubanAlbumStandardSavesEveryPhotoOfEveryPage()
+        Desk.Run(Sub(d)
+                     Dim f As Form1 = d.Open()
+                     Dim save As String = d.Download(f, "http://www.douban.com/photos/album/1001/?start=18")
+                     Dim a = Desk.Album("douban", "1001")
+                     Dim folder As String = Path.Combine(save, a.Title)
+                     Assert.Equal("下载完毕，共100张", f.iAlbum.Text)
+                     For Each p In a.Photos
+                         Assert.Equal(Desk.Picture(p), File.ReadAllBytes(Path.Combine(folder, "p" & p.Id & ".jpg")))
+                     Next
+                     Assert.Equal(102, Directory.GetFiles(folder).Length)
+                     Dim html As String = File.ReadAllText(Path.Combine(folder, a.Title & ".html"), Gb)
+                     Assert.Contains("<title>" & a.Title & "</title>", html)
+                     Assert.Contains("<b>p100109.jpg</b>" & vbCrLf & "<br>" & vbCrLf & "<img src=""p100109.jpg""/>" & vbCrLf & "<br>" & vbCrLf & "花9" & vbCrLf, html)
+                     Assert.Equal("", File.ReadAllText(Path.Combine(folder, "下载失败文件.txt")))
+                     Assert.Contains("http://www.douban.com/photos/album/1001/ download finish", LinkList(save))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DoubanBigPhotoTakesTheLargeCopyWhereThereIsOne()
+        Desk.Run(Sub(d)
+                     Dim save As String = d.Download(d.Open(), "http://www.douban.com/photos/album/1002/", bigPhoto:=True)
+                     For Each p In Desk.Album("douban", "1002").Photos
+                         Assert.Equal(Desk.Picture(p, If(p.Large, "large", "")), File.ReadAllBytes(Path.Combine(save, "小城故事", "p" & p.Id & ".jpg")))
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CelebrityAndMusicianBigPhotosAreTheRawCopies()
+        Desk.Run(Sub(d)
+                     Dim f As Form1 = d.Open()
+                     Dim save As String = d.Download(f, "http://movie.douban.com/celebrity/3001/photos/" & vbCrLf & "http://music.douban.com/musician/3002/photos/", bigPhoto:=True)
+                     Assert.Equal("下载完毕，共50张", f.iAlbum.Text)
+                     For Each a In {Desk.Album("celebrity", "3001"), Desk.Album("musician", "3002")}
+                         For Each p In a.Photos
+                             Assert.Equal(Desk.Picture(p, "raw"), File.ReadAllBytes(Path.Combine(save, a.Title, "p" & p.Id & ".jpg")))
+                         Next
+                     Next
+                     Assert.Contains("<br>" & vbCrLf & "剧照45" & vbCrLf, File.ReadAllText(Path.Combine(save, "某演员的图片", "某演员的图片.html"), Gb))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OnlineAlbumLinksEachPhotoToItsAuthor()
+        Desk.Run(Sub(d)
+                     Dim save As String = d.Download(d.Open(), "http://www.douban.com/online/2001/album/2001/")
+                     Dim a = Desk.Album("online", "2001")
+                     Dim html As String = File.ReadAllText(Path.Combine(save, a.Title, a.Title & ".html"), Gb)
+                     For Each p In a.Photos
+                         Assert.Equal(Desk.Picture(p), File.ReadAllBytes(Path.Combine(save, a.Title, "p" & p.Id & ".jpg")))
+                         If p.Author = "" Then
+                             Assert.Contains("<br>" & vbCrLf & "<img src=""p" & p.Id & ".jpg""/>", html)
+                         Else
+                             Assert.Contains("<a href=""http://www.douban.com/people/" & p.Author & "/", html)
+                         End If
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PconlineAlbumSavesTheListPagePhotos()
+        Desk.Run(Sub(d)
+                     Dim save As String = d.Download(d.Open(), "http://dp.pconline.com.cn/photo/4001.html")
+                     Dim a = Desk.Album("pconline", "4001")
+                     Assert.Equal(a.Photos.Select(Function(p) Desk.Picture(p)), Enumerable.Range(1, 4).Select(Function(i) File.ReadAllBytes(Path.Combine(save, "山水1", i & ".jpg"))))
+                     Assert.Contains("http://dp.pconline.com.cn/photo/list_4001.html download finish", LinkList(save))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PconlineUserDownloadsEveryAlbumOfEveryPage()
+        Desk.Run(Sub(d)
+                     Dim f As Form1 = d.Open()
+                     Dim save As String = d.Download(f, "http://dp.pconline.com.cn/lens/myphoto.html")
+                     Dim albums = Desk.Stub.Albums.Where(Function(a) a.Owner = "lens").ToList
+                     Assert.Equal(5, albums.Count)
+                     Assert.Equal("下载完毕，共" & albums.Sum(Function(a) a.Photos.Count) & "张", f.iAlbum.Text)
+                     For Each a In albums
+                         For i As Integer = 1 To a.Photos.Count
+                             Assert.Equal(Desk.Picture(a.Photos(i - 1)), File.ReadAllBytes(Path.Combine(save, a.Title, i & ".jpg")))
+                         Next
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Album163IsReadAsGbk()
+        Desk.Run(Sub(d)
+                     Dim save As String = d.Download(d.Open(), "http://pp.163.com/alice/pp/5001.html")
+                     Dim a = Desk.Album("163", "5001")
+                     For i As Integer = 1 To a.Photos.Count
+                         Assert.Equal(Desk.Picture(a.Photos(i - 1)), File.ReadAllBytes(Path.Combine(save, "海边", i & ".jpg")))
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HuabanBoardSavesAllPinsWithTheirTypesAndCaptions()
+        Desk.Run(Sub(d)
+                     Dim f As Form1 = d.Open()
+                     Dim save As String = d.Download(f, "http://huaban.com/boards/6001/")
+                     Dim a = Desk.Album("board", "6001")
+                     Dim folder As String = Path.Combine(save, "猫咪_花瓣")
+                     Dim html As String = File.ReadAllText(Path.Combine(folder, "猫咪_花瓣.html"), Gb)
+                     Assert.Equal("下载完毕，共130张", f.iAlbum.Text)
+                     For i As Integer = 1 To a.Photos.Count
+                         Dim p = a.Photos(i - 1)
+                         Dim name As String = i & "." & If(p.Type.EndsWith("jpeg"), "jpg", p.Type)
+                         Assert.Equal(Desk.Picture(p), File.ReadAllBytes(Path.Combine(folder, name)))
+                         Assert.Contains("<img src=""" & name & """/>" & vbCrLf & "<br>" & vbCrLf & p.Caption & vbCrLf, html)
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HuabanUserDownloadsEveryBoard()
+        Desk.Run(Sub(d)
+                     Dim save As String = d.Download(d.Open(), "http://huaban.com/mika/")
+                     For Each a In Desk.Stub.Albums.Where(Function(x) x.Owner = "mika")
+                         Assert.Equal(a.Photos.Count + 2, Directory.GetFiles(Path.Combine(save, a.Title & "_花瓣")).Length)
+                     Next
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HuabanSearchReadsEveryResultPage()
+        Desk.Run(Sub(d)
+                     Dim f As Form1 = d.Open()
+                     Dim save As String = d.Download(f, "http://huaban.com/search/?q=cat")
+                     Assert.Equal("下载完毕，共120张", f.iAlbum.Text)
+                     Assert.Equal(Desk.Picture(Desk.Album("search", "cat").Photos.Last), File.ReadAllBytes(Path.Combine(save, "cat_花瓣搜索", "120.jpg")))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OneFolderPutsEverythingInTheSaveFolderUnderTheAlbumName()
+        Desk.Run(Sub(d)
+                     Dim save As String = d.Download(d.Open(), "http://www.douban.com/photos/album/1002/", oneFolder:=True)
+                     Dim a = Desk.Album("douban", "1002")
+                     Assert.Empty(Directory.GetDirectories(save))
+                     For Each p In a.Photos
+                         Assert.Equal(Desk.Picture(p), File.ReadAllBytes(Path.Combine(save, a.Title & "p" & p.Id & ".jpg")))
+                     Next
+                     Assert.Contains("<img src=""小城故事p100201.jpg""/>", File.ReadAllText(Path.Combine(save, a.Title & ".html"), Gb))
+                     Assert.True(File.Exists(Path.Combine(save, a.Title & "下载失败文件.txt")))
+                 End Sub)
+    End Sub
+
+End Class
