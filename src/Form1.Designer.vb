@@ -54,6 +54,8 @@ Partial Class Form1
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.llUpdateAddr = New System.Windows.Forms.LinkLabel()
         Me.llAbout = New System.Windows.Forms.LinkLabel()
+        Me.llActivate = New System.Windows.Forms.LinkLabel()
+        Me.llDonate = New System.Windows.Forms.LinkLabel()
         Me.TabControl1.SuspendLayout()
         Me.TabPage1.SuspendLayout()
         Me.Panel1.SuspendLayout()
@@ -318,6 +320,8 @@ Partial Class Form1
         'TabPage3
         '
         Me.TabPage3.BackColor = System.Drawing.Color.LightGray
+        Me.TabPage3.Controls.Add(Me.llDonate)
+        Me.TabPage3.Controls.Add(Me.llActivate)
         Me.TabPage3.Controls.Add(Me.llHelp)
         Me.TabPage3.Controls.Add(Me.Button1)
         Me.TabPage3.Controls.Add(Me.LinkLabel1)
@@ -340,6 +344,26 @@ Partial Class Form1
         Me.llHelp.TabIndex = 19
         Me.llHelp.TabStop = True
         Me.llHelp.Text = "使用帮助"
+        '
+        'llActivate
+        '
+        Me.llActivate.AutoSize = True
+        Me.llActivate.Location = New System.Drawing.Point(179, 3)
+        Me.llActivate.Name = "llActivate"
+        Me.llActivate.Size = New System.Drawing.Size(53, 12)
+        Me.llActivate.TabIndex = 20
+        Me.llActivate.TabStop = True
+        Me.llActivate.Text = "激活软件"
+        '
+        'llDonate
+        '
+        Me.llDonate.AutoSize = True
+        Me.llDonate.Location = New System.Drawing.Point(238, 3)
+        Me.llDonate.Name = "llDonate"
+        Me.llDonate.Size = New System.Drawing.Size(29, 12)
+        Me.llDonate.TabIndex = 21
+        Me.llDonate.TabStop = True
+        Me.llDonate.Text = "捐赠"
         '
         'Button1
         '
@@ -451,5 +475,7 @@ Partial Class Form1
     Friend WithEvents cbOnefolder As System.Windows.Forms.CheckBox
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents llHelp As System.Windows.Forms.LinkLabel
+    Friend WithEvents llActivate As System.Windows.Forms.LinkLabel
+    Friend WithEvents llDonate As System.Windows.Forms.LinkLabel
 
 End Class

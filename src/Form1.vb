@@ -1188,7 +1188,7 @@ Public Class Form1
         Dialog1.ShowDialog()
     End Sub
 
-    Private Sub llActivate_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub llActivate_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llActivate.LinkClicked
         Try
             Using gMac As New GetMachineCode
                 dlgActivate.tbSerialNo.Text = gMac.GetMachineCode()
@@ -1204,7 +1204,7 @@ Public Class Form1
         Process.Start("http://community.example/group/topic/100003/")
     End Sub
 
-    Private Sub llDonate_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub llDonate_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llDonate.LinkClicked
         dlgDonate.StartPosition = FormStartPosition.CenterParent
         dlgDonate.ShowDialog()
     End Sub

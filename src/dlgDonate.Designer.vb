@@ -30,6 +30,7 @@ Partial Class dlgDonate
         Me.Label4 = New System.Windows.Forms.Label()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.llQQ = New System.Windows.Forms.LinkLabel()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox2, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
@@ -109,11 +110,22 @@ Partial Class dlgDonate
         Me.TextBox1.TabIndex = 8
         Me.TextBox1.Text = "donor@mail.example"
         '
+        'llQQ
+        '
+        Me.llQQ.AutoSize = True
+        Me.llQQ.Location = New System.Drawing.Point(314, 120)
+        Me.llQQ.Name = "llQQ"
+        Me.llQQ.Size = New System.Drawing.Size(65, 12)
+        Me.llQQ.TabIndex = 9
+        Me.llQQ.TabStop = True
+        Me.llQQ.Text = "QQ联系作者"
+        '
         'dlgDonate
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(541, 391)
+        Me.Controls.Add(Me.llQQ)
         Me.Controls.Add(Me.TextBox1)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.Label4)
@@ -143,5 +155,6 @@ Partial Class dlgDonate
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents llQQ As System.Windows.Forms.LinkLabel
 
 End Class

@@ -11,6 +11,7 @@ Imports SiteStub
 Public Class Desk
     Public Shared ReadOnly Stub As New SiteServer(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sites.txt"))
     Private Shared ReadOnly StubPort As Integer = StartStub()
+    Private Shared ReadOnly Registry As String = CopyRegistry()
 
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "doup-" & Guid.NewGuid.ToString("N"))
     Public ReadOnly Messages As New List(Of String)
@@ -25,6 +26,19 @@ Public Class Desk
         probe.Stop()
         Stub.Start(port)
         Return port
+    End Function
+
+    ''' <summary>Mono reads the registry from the folder MONO_REGISTRY_PATH names: a copy of the stand-in's.</summary>
+    Private Shared Function CopyRegistry() As String
+        Dim copy As String = Path.Combine(Path.GetTempPath(), "doup-registry-" & Guid.NewGuid.ToString("N"))
+        Dim from As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry")
+        For Each f As String In Directory.GetFiles(from, "*", SearchOption.AllDirectories)
+            Dim target As String = copy & f.Substring(from.Length)
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            File.Copy(f, target)
+        Next
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", copy)
+        Return copy
     End Function
 
     ''' <summary>Runs body on a new UI thread in a new working folder, online through the stand-in or with no connection.</summary>
@@ -76,13 +90,17 @@ Public Class Desk
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-            If Not f.Visible OrElse handled.Contains(f) Then Continue For
-            handled.Add(f)
-            If f.GetType.Name = "MessageBoxForm" Then
+            If Not f.Visible Then
+                handled.Remove(f)
+            ElseIf Not handled.Add(f) Then
+            ElseIf f.GetType.Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = Answer
             ElseIf f.Modal Then
-                f.BeginInvoke(Sub() Handle(f))
+                f.BeginInvoke(Sub()
+                                  Handle(f)
+                                  handled.Remove(f)
+                              End Sub)
             End If
         Next
     End Sub
@@ -95,6 +113,15 @@ Public Class Desk
             Application.DoEvents()
             Thread.Sleep(10)
         Loop
+    End Sub
+
+    ''' <summary>Clicks a link label as a user would: its LinkClicked handlers run.</summary>
+    Public Shared Sub ClickLink(ByVal link As LinkLabel)
+        Try
+            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+        Catch ex As TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+        End Try
     End Sub
 
     ''' <summary>Form1 made and shown as the program shows it.</summary>

@@ -44,9 +44,11 @@ Public Class DownloadTests
                      Dim f As Form1 = d.Open()
                      Dim save As String = d.Download(f, "http://movie.douban.com/celebrity/3001/photos/" & vbCrLf & "http://music.douban.com/musician/3002/photos/", bigPhoto:=True)
                      Assert.Equal("下载完毕，共50张", f.iAlbum.Text)
-                     For Each a In {Desk.Album("celebrity", "3001"), Desk.Album("musician", "3002")}
+                     ' The musician's album is "乐队: 现场/2013": the characters a folder cannot hold become spaces.
+                     For Each folder In {"某演员的图片", "乐队  现场 2013"}
+                         Dim a = Desk.Stub.Albums.Single(Function(x) x.Title.Replace(":", " ").Replace("/", " ") = folder)
                          For Each p In a.Photos
-                             Assert.Equal(Desk.Picture(p, "raw"), File.ReadAllBytes(Path.Combine(save, a.Title, "p" & p.Id & ".jpg")))
+                             Assert.Equal(Desk.Picture(p, "raw"), File.ReadAllBytes(Path.Combine(save, folder, "p" & p.Id & ".jpg")))
                          Next
                      Next
                      Assert.Contains("<br>" & vbCrLf & "剧照45" & vbCrLf, File.ReadAllText(Path.Combine(save, "某演员的图片", "某演员的图片.html"), Gb))
@@ -156,6 +158,21 @@ Public Class DownloadTests
                      Next
                      Assert.Contains("<img src=""小城故事p100201.jpg""/>", File.ReadAllText(Path.Combine(save, a.Title & ".html"), Gb))
                      Assert.True(File.Exists(Path.Combine(save, a.Title & "下载失败文件.txt")))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LinkChecksStopBeforeAnyDownload()
+        Desk.Run(Sub(d)
+                     Dim f As Form1 = d.Open()
+                     f.tSavePath.Text = Path.Combine(d.Folder, "save")
+                     For Each links As String In {"", "http://www.example.com/album/1/", "http://www.douban.com/photos/album/1001/" & vbCrLf & "http://huaban.com/boards/6001/", "http://huaban.com/boards/6001/" & vbCrLf & "http://huaban.com/search/?q=cat"}
+                         f.tLink.Text = links
+                         f.btnDownload.PerformClick()
+                         Assert.True(f.btnDownload.Enabled)
+                     Next
+                     Assert.Equal({"请检查输入的链接地址", "请检查输入的链接地址：第2个", "请检查输入的链接地址：第2个"}, d.Messages)
+                     Assert.Empty(Directory.GetFileSystemEntries(f.tSavePath.Text))
                  End Sub)
     End Sub
 

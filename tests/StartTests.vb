@@ -25,8 +25,8 @@ Public Class StartTests
     Public Sub StartOpensForm1AndMakesTheIni()
         Desk.Run(Sub(d)
                      Assert.Equal({"下载", "帮助"}, Start(d))
-                     Assert.True(File.Exists(Path.Combine(d.Folder, "Doupi.ini")))
                      Assert.Equal({"确定退出？"}, d.Messages)
+                     Assert.Equal({"#save folder ", "#SaveInOneFolder NO"}, File.ReadAllLines(Path.Combine(d.Folder, "Doupi.ini")).Where(Function(l) l <> ""))
                  End Sub)
     End Sub
 
