@@ -147,8 +147,17 @@ Public Class Desk
         Return Stub.Albums.First(Function(a) a.Kind = kind AndAlso a.Key = key)
     End Function
 
-    ''' <summary>The bytes the stand-in serves for a photo's copy.</summary>
-    Public Shared Function Picture(ByVal p As SitePhoto, Optional ByVal copy As String = "") As Byte()
-        Return SiteServer.Image(p, copy)
-    End Function
+    ''' <summary>Each photo is saved in folder under its name (from the photo and its 1-based place), with the bytes of the copy the stand-in serves.</summary>
+    Public Shared Sub AssertSaved(ByVal photos As IEnumerable(Of SitePhoto), ByVal folder As String, ByVal name As Func(Of SitePhoto, Integer, String), Optional ByVal copy As Func(Of SitePhoto, String) = Nothing)
+        Dim place As Integer = 0
+        For Each p As SitePhoto In photos
+            place += 1
+            Assert.Equal(SiteServer.Image(p, If(copy Is Nothing, "", copy(p))), File.ReadAllBytes(Path.Combine(folder, name(p, place))))
+        Next
+    End Sub
+
+    ''' <summary>Douban's names: the photo's id.</summary>
+    Public Shared ReadOnly ById As Func(Of SitePhoto, Integer, String) = Function(p, place) "p" & p.Id & ".jpg"
+    ''' <summary>pconline's and 163's names: the place in the album.</summary>
+    Public Shared ReadOnly ByPlace As Func(Of SitePhoto, Integer, String) = Function(p, place) place & ".jpg"
 End Class

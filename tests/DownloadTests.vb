@@ -16,9 +16,7 @@ Public Class DownloadTests
                      Dim a = Desk.Album("douban", "1001")
                      Dim folder As String = Path.Combine(save, a.Title)
                      Assert.Equal("下载完毕，共100张", f.iAlbum.Text)
-                     For Each p In a.Photos
-                         Assert.Equal(Desk.Picture(p), File.ReadAllBytes(Path.Combine(folder, "p" & p.Id & ".jpg")))
-                     Next
+                     Desk.AssertSaved(a.Photos, folder, Desk.ById)
                      Assert.Equal(102, Directory.GetFiles(folder).Length)
                      Dim html As String = File.ReadAllText(Path.Combine(folder, a.Title & ".html"), Gb)
                      Assert.Contains("<title>" & a.Title & "</title>", html)
@@ -32,9 +30,7 @@ Public Class DownloadTests
     Public Sub DoubanBigPhotoTakesTheLargeCopyWhereThereIsOne()
         Desk.Run(Sub(d)
                      Dim save As String = d.Download(d.Open(), "http://www.douban.com/photos/album/1002/", bigPhoto:=True)
-                     For Each p In Desk.Album("douban", "1002").Photos
-                         Assert.Equal(Desk.Picture(p, If(p.Large, "large", "")), File.ReadAllBytes(Path.Combine(save, "小城故事", "p" & p.Id & ".jpg")))
-                     Next
+                     Desk.AssertSaved(Desk.Album("douban", "1002").Photos, Path.Combine(save, "小城故事"), Desk.ById, Function(p) If(p.Large, "large", ""))
                  End Sub)
     End Sub
 
@@ -47,9 +43,7 @@ Public Class DownloadTests
                      ' The musician's album is "乐队: 现场/2013": the characters a folder cannot hold become spaces.
                      For Each folder In {"某演员的图片", "乐队  现场 2013"}
                          Dim a = Desk.Stub.Albums.Single(Function(x) x.Title.Replace(":", " ").Replace("/", " ") = folder)
-                         For Each p In a.Photos
-                             Assert.Equal(Desk.Picture(p, "raw"), File.ReadAllBytes(Path.Combine(save, folder, "p" & p.Id & ".jpg")))
-                         Next
+                         Desk.AssertSaved(a.Photos, Path.Combine(save, folder), Desk.ById, Function(p) "raw")
                      Next
                      Assert.Contains("<br>" & vbCrLf & "剧照45" & vbCrLf, File.ReadAllText(Path.Combine(save, "某演员的图片", "某演员的图片.html"), Gb))
                  End Sub)
@@ -61,8 +55,8 @@ Public Class DownloadTests
                      Dim save As String = d.Download(d.Open(), "http://www.douban.com/online/2001/album/2001/")
                      Dim a = Desk.Album("online", "2001")
                      Dim html As String = File.ReadAllText(Path.Combine(save, a.Title, a.Title & ".html"), Gb)
+                     Desk.AssertSaved(a.Photos, Path.Combine(save, a.Title), Desk.ById)
                      For Each p In a.Photos
-                         Assert.Equal(Desk.Picture(p), File.ReadAllBytes(Path.Combine(save, a.Title, "p" & p.Id & ".jpg")))
                          If p.Author = "" Then
                              Assert.Contains("<br>" & vbCrLf & "<img src=""p" & p.Id & ".jpg""/>", html)
                          Else
@@ -77,7 +71,8 @@ Public Class DownloadTests
         Desk.Run(Sub(d)
                      Dim save As String = d.Download(d.Open(), "http://dp.pconline.com.cn/photo/4001.html")
                      Dim a = Desk.Album("pconline", "4001")
-                     Assert.Equal(a.Photos.Select(Function(p) Desk.Picture(p)), Enumerable.Range(1, 4).Select(Function(i) File.ReadAllBytes(Path.Combine(save, "山水1", i & ".jpg"))))
+                     Assert.Equal(4, a.Photos.Count)
+                     Desk.AssertSaved(a.Photos, Path.Combine(save, "山水1"), Desk.ByPlace)
                      Assert.Contains("http://dp.pconline.com.cn/photo/list_4001.html download finish", LinkList(save))
                  End Sub)
     End Sub
@@ -91,9 +86,7 @@ Public Class DownloadTests
                      Assert.Equal(5, albums.Count)
                      Assert.Equal("下载完毕，共" & albums.Sum(Function(a) a.Photos.Count) & "张", f.iAlbum.Text)
                      For Each a In albums
-                         For i As Integer = 1 To a.Photos.Count
-                             Assert.Equal(Desk.Picture(a.Photos(i - 1)), File.ReadAllBytes(Path.Combine(save, a.Title, i & ".jpg")))
-                         Next
+                         Desk.AssertSaved(a.Photos, Path.Combine(save, a.Title), Desk.ByPlace)
                      Next
                  End Sub)
     End Sub
@@ -102,10 +95,7 @@ Public Class DownloadTests
     Public Sub Album163IsReadAsGbk()
         Desk.Run(Sub(d)
                      Dim save As String = d.Download(d.Open(), "http://pp.163.com/alice/pp/5001.html")
-                     Dim a = Desk.Album("163", "5001")
-                     For i As Integer = 1 To a.Photos.Count
-                         Assert.Equal(Desk.Picture(a.Photos(i - 1)), File.ReadAllBytes(Path.Combine(save, "海边", i & ".jpg")))
-                     Next
+                     Desk.AssertSaved(Desk.Album("163", "5001").Photos, Path.Combine(save, "海边"), Desk.ByPlace)
                  End Sub)
     End Sub
 
@@ -117,12 +107,11 @@ Public Class DownloadTests
                      Dim a = Desk.Album("board", "6001")
                      Dim folder As String = Path.Combine(save, "猫咪_花瓣")
                      Dim html As String = File.ReadAllText(Path.Combine(folder, "猫咪_花瓣.html"), Gb)
+                     Dim name As Func(Of SiteStub.SitePhoto, Integer, String) = Function(p, place) place & "." & If(p.Type.EndsWith("jpeg"), "jpg", p.Type)
                      Assert.Equal("下载完毕，共130张", f.iAlbum.Text)
+                     Desk.AssertSaved(a.Photos, folder, name)
                      For i As Integer = 1 To a.Photos.Count
-                         Dim p = a.Photos(i - 1)
-                         Dim name As String = i & "." & If(p.Type.EndsWith("jpeg"), "jpg", p.Type)
-                         Assert.Equal(Desk.Picture(p), File.ReadAllBytes(Path.Combine(folder, name)))
-                         Assert.Contains("<img src=""" & name & """/>" & vbCrLf & "<br>" & vbCrLf & p.Caption & vbCrLf, html)
+                         Assert.Contains("<img src=""" & name(a.Photos(i - 1), i) & """/>" & vbCrLf & "<br>" & vbCrLf & a.Photos(i - 1).Caption & vbCrLf, html)
                      Next
                  End Sub)
     End Sub
@@ -143,7 +132,7 @@ Public Class DownloadTests
                      Dim f As Form1 = d.Open()
                      Dim save As String = d.Download(f, "http://huaban.com/search/?q=cat")
                      Assert.Equal("下载完毕，共120张", f.iAlbum.Text)
-                     Assert.Equal(Desk.Picture(Desk.Album("search", "cat").Photos.Last), File.ReadAllBytes(Path.Combine(save, "cat_花瓣搜索", "120.jpg")))
+                     Desk.AssertSaved(Desk.Album("search", "cat").Photos, Path.Combine(save, "cat_花瓣搜索"), Desk.ByPlace)
                  End Sub)
     End Sub
 
@@ -153,9 +142,7 @@ Public Class DownloadTests
                      Dim save As String = d.Download(d.Open(), "http://www.douban.com/photos/album/1002/", oneFolder:=True)
                      Dim a = Desk.Album("douban", "1002")
                      Assert.Empty(Directory.GetDirectories(save))
-                     For Each p In a.Photos
-                         Assert.Equal(Desk.Picture(p), File.ReadAllBytes(Path.Combine(save, a.Title & "p" & p.Id & ".jpg")))
-                     Next
+                     Desk.AssertSaved(a.Photos, save, Function(p, place) a.Title & Desk.ById(p, place))
                      Assert.Contains("<img src=""小城故事p100201.jpg""/>", File.ReadAllText(Path.Combine(save, a.Title & ".html"), Gb))
                      Assert.True(File.Exists(Path.Combine(save, a.Title & "下载失败文件.txt")))
                  End Sub)
