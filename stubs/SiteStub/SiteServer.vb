@@ -78,38 +78,35 @@ Public Class SiteServer
     Private Function Render(ByVal url As Uri, ByVal response As HttpListenerResponse) As Byte()
         Dim host As String = url.Host
         Dim path As String = url.AbsolutePath
-        Dim m As Match
         response.ContentType = "text/html"
         If host = "www.baidu.com" Then Return Encoding.UTF8.GetBytes("<html><title>百度一下</title></html>")
         If host.StartsWith("img") Then Return Picture(url, response)
 
+        ' An address that does not match its pattern gives an empty key, which names no album.
+        Dim a As SiteAlbum
         If host.EndsWith("douban.com") Then
-            m = Regex.Match(path, "^/(photos/album|online|celebrity|musician)/(\d+)/")
-            Dim kind As String = If(m.Groups(1).Value = "photos/album", "douban", m.Groups(1).Value)
-            Dim a As SiteAlbum = Find(kind, m.Groups(2).Value)
-            If m.Success AndAlso a IsNot Nothing Then Return Encoding.UTF8.GetBytes(DoubanPage(a, Val(Query(url, "start"))))
+            Dim m As Match = Regex.Match(path, "^/(photos/album|online|celebrity|musician)/(\d+)/")
+            a = Find(If(m.Groups(1).Value = "photos/album", "douban", m.Groups(1).Value), m.Groups(2).Value)
+            If a IsNot Nothing Then Return Encoding.UTF8.GetBytes(DoubanPage(a, Val(Query(url, "start"))))
         ElseIf host.EndsWith("pconline.com.cn") Then
-            m = Regex.Match(path, "^/photo/list_(\d+)\.html$")
-            If m.Success AndAlso Find("pconline", m.Groups(1).Value) IsNot Nothing Then
-                Return Encoding.GetEncoding("gb2312").GetBytes(PconlineAlbum(Find("pconline", m.Groups(1).Value)))
-            End If
-            m = Regex.Match(path, "^/(\w+)/myphoto(?:_p(\d+))?\.html$")
+            a = Find("pconline", Regex.Match(path, "^/photo/list_(\d+)\.html$").Groups(1).Value)
+            If a IsNot Nothing Then Return Encoding.GetEncoding("gb2312").GetBytes(PconlineAlbum(a))
+            Dim m As Match = Regex.Match(path, "^/(\w+)/myphoto(?:_p(\d+))?\.html$")
             If m.Success Then Return Encoding.GetEncoding("gb2312").GetBytes(PconlineUser(m.Groups(1).Value, CInt(Val(m.Groups(2).Value))))
         ElseIf host = "pp.163.com" Then
-            m = Regex.Match(path, "^/\w+/pp/(\d+)\.html$")
-            If m.Success AndAlso Find("163", m.Groups(1).Value) IsNot Nothing Then
-                Return Encoding.GetEncoding("gbk").GetBytes(Album163(Find("163", m.Groups(1).Value)))
-            End If
+            a = Find("163", Regex.Match(path, "^/\w+/pp/(\d+)\.html$").Groups(1).Value)
+            If a IsNot Nothing Then Return Encoding.GetEncoding("gbk").GetBytes(Album163(a))
         ElseIf host = "huaban.com" Then
             Dim limit As Integer = If(Query(url, "limit") = "", 100, CInt(Query(url, "limit")))
-            m = Regex.Match(path, "^/boards/(\d+)/$")
-            If m.Success AndAlso Find("board", m.Groups(1).Value) IsNot Nothing Then
-                Return Encoding.UTF8.GetBytes(Board(Find("board", m.Groups(1).Value), Query(url, "max"), limit))
-            ElseIf path = "/search/" AndAlso Find("search", Query(url, "q")) IsNot Nothing Then
-                Return Encoding.UTF8.GetBytes(Search(Find("search", Query(url, "q")), CInt(Val(Query(url, "page"))), CInt(Val(Query(url, "per_page")))))
+            a = Find("board", Regex.Match(path, "^/boards/(\d+)/$").Groups(1).Value)
+            If a IsNot Nothing Then Return Encoding.UTF8.GetBytes(Board(a, Query(url, "max"), limit))
+            If path = "/search/" Then
+                a = Find("search", Query(url, "q"))
+                If a IsNot Nothing Then Return Encoding.UTF8.GetBytes(Search(a, CInt(Val(Query(url, "page"))), CInt(Val(Query(url, "per_page")))))
+                Return Nothing
             End If
-            m = Regex.Match(path, "^/(\w+)/$")
-            If m.Success AndAlso path <> "/search/" Then Return Encoding.UTF8.GetBytes(HuabanUser(m.Groups(1).Value, Query(url, "max"), limit))
+            Dim m As Match = Regex.Match(path, "^/(\w+)/$")
+            If m.Success Then Return Encoding.UTF8.GetBytes(HuabanUser(m.Groups(1).Value, Query(url, "max"), limit))
         End If
         Return Nothing
     End Function
