@@ -215,6 +215,7 @@ Public Class Form1
             FileManage.WriteFile(strSavePath & "\下载链接.txt", strList)
 
             For linkIndex As Integer = 0 To strAlbumLink.Count - 1
+                photosFailed.Clear()
                 '开始下载，在label1内报告信息
                 SetText("第" & linkIndex + 1 & "个链接,分析中...")
                 highestPercentageReached = 0
@@ -510,7 +511,9 @@ Public Class Form1
                     End If
                 End Using
             Catch x As Exception
-                photosFailed.Add(strPL)
+                SyncLock photosFailed
+                    photosFailed.Add(strPL)
+                End SyncLock
             End Try
 
         End Try
@@ -538,7 +541,9 @@ Public Class Form1
                     End If
                 End Using
             Catch x As Exception
-                photosFailed.Add(strPL)
+                SyncLock photosFailed
+                    photosFailed.Add(strPL)
+                End SyncLock
             End Try
 
         End Try
@@ -566,7 +571,9 @@ Public Class Form1
                     End If
                 End Using
             Catch x As Exception
-                photosFailed.Add(strPL)
+                SyncLock photosFailed
+                    photosFailed.Add(strPL)
+                End SyncLock
             End Try
 
         End Try
@@ -581,7 +588,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & photos(idx).ph_id) = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & photos(idx).ph_id) = False Then
                     Dim strPl As String = photos(idx).link '先取得要下载的链接
                     DP(strPl, idx)
                 End If
@@ -596,7 +603,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & photos(idx).ph_id) = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & photos(idx).ph_id) = False Then
                     Dim strPl As String = photos(idx).link '先取得要下载的链接
                     DP(strPl, idx)
                 End If
@@ -619,7 +626,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & photos(idx).ph_id) = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & photos(idx).ph_id) = False Then
 
                     Dim strPl As String = strDoubanRawPt & photos(idx).ph_id '先取得要下载的链接
                     DP(strPl, idx)
@@ -635,7 +642,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & photos(idx).ph_id) = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & photos(idx).ph_id) = False Then
 
                     Dim strPl As String = strDoubanRawPt & photos(idx).ph_id '先取得要下载的链接
                     DP(strPl, idx)
@@ -658,7 +665,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & photos(idx).ph_id) = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & photos(idx).ph_id) = False Then
                     Dim strPl As String
                     If BPicExist(strDoubanBPt & photos(idx).ph_id) Then
                         strPl = strDoubanBPt & photos(idx).ph_id
@@ -678,7 +685,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & photos(idx).ph_id) = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & photos(idx).ph_id) = False Then
                     Dim strPl As String
                     If BPicExist(strDoubanBPt & photos(idx).ph_id) Then
                         strPl = strDoubanBPt & photos(idx).ph_id
@@ -706,7 +713,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & idx + 1 & ".jpg") = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & idx + 1 & ".jpg") = False Then
                     Dim strPl As String = strPhotoList(idx) '先取得要下载的链接
                     DPtpy(strPl, idx)
                 End If
@@ -721,7 +728,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & idx + 1 & ".jpg") = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & idx + 1 & ".jpg") = False Then
                     Dim strPl As String = strPhotoList(idx) '先取得要下载的链接
                     DPtpy(strPl, idx)
                 End If
@@ -744,7 +751,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & idx + 1 & ".jpg") = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & idx + 1 & ".jpg") = False Then
                     Dim strPl As String = strPhotoList(idx) '先取得要下载的链接
                     DPtpy(strPl, idx)
                 End If
@@ -759,7 +766,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & idx + 1 & ".jpg") = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & idx + 1 & ".jpg") = False Then
                     Dim strPl As String = strPhotoList(idx) '先取得要下载的链接
                     DPtpy(strPl, idx)
                 End If
@@ -782,7 +789,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & idx + 1 & "." & pins(idx).type) = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & idx + 1 & "." & pins(idx).type) = False Then
                     Dim strPl As String = pins(idx).link '先取得要下载的链接
                     DPhb(strPl, idx)
                 End If
@@ -797,7 +804,7 @@ Public Class Form1
                 If bCanceled = True Then
                     Exit For
                 End If
-                If File.Exists(strSavePath & "\" & strAlbumName & "\" & idx + 1 & "." & pins(idx).type) = False Then
+                If File.Exists(strSavePath & "\" & strAlbumName & If(bSaveInOneFolder, "", "\") & idx + 1 & "." & pins(idx).type) = False Then
                     Dim strPl As String = pins(idx).link '先取得要下载的链接
                     DPhb(strPl, idx)
                 End If

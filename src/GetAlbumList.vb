@@ -60,6 +60,7 @@ Public Class GetAlbumList
             If nPages > 1 Then
                 Dim X As sT
                 Dim mh As ManualResetEvent
+                mhs.Clear()
                 For i As Integer = 1 To nThreadNum
                     mh = New ManualResetEvent(False)
                     mhs.Add(mh)
@@ -152,11 +153,8 @@ Public Class GetAlbumList
             End If
             albumLinks = objAnalyze.strMatchList(strPattern, strWebCode)    '相簿地址集合
             '生成用户主页内所有相簿地址集合
-            If albumLinks.Count <> 0 Then
-                ' Duplicates are removed. With no match, strAlbumList keeps whatever it held
-                ' before.
-                strAlbumList = albumLinks.Distinct.ToArray
-            End If
+            ' Duplicates are removed. With no match, strAlbumList is empty.
+            strAlbumList = albumLinks.Distinct.ToArray
             For i As Integer = 0 To strAlbumList.Count - 1     '将获取到的相簿地址转换为相簿地址列表页地址
                 ' Turns ".../photo/N.html" into the list page ".../photo/list_N.html".
                 strAlbumList(i) = strAlbumList(i).Replace("photo/", "photo/list_")
@@ -204,7 +202,8 @@ Public Class GetAlbumList
                     strAlbumList(i) = "http://huaban.com/boards/" & album_arr(i) & "/"
                 Next
             End Using
-        Catch
+        Catch ex As Exception
+            Throw New Exception(ex.Message)
         End Try
     End Sub
 

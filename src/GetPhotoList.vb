@@ -93,6 +93,7 @@ Public Class GetPhotoList
             If strPageList.Count = 0 Then Exit Sub '未获取到专辑数
 
             Dim Param As sT
+            mhs.Clear()
             For i As Integer = 1 To nThreadNum
                 Dim mh As New Threading.ManualResetEvent(False)
                 mhs.Add(mh)
@@ -407,10 +408,8 @@ Public Class GetPhotoList
                 strAlbumName = strAlbumName.Replace("_太平洋电脑网摄影部落", "")
                 Dim MatchResults() As String = objAnalyze.strMatchList(pat, strWebCode) '第一次匹配图片的结果
 
-                If MatchResults.Count <> 0 Then
-                    '第一次正则匹配，获取的 DATA-SRC 真实地址，是PH地址，原图是JP，故再进行字符串替换
-                    strPhotoList = MatchResults
-                End If
+                '第一次正则匹配，获取的 DATA-SRC 真实地址，是PH地址，原图是JP，故再进行字符串替换
+                strPhotoList = MatchResults
 
                 Dim i As Integer
                 For i = 0 To strPhotoList.Count - 1

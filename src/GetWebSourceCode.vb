@@ -22,14 +22,16 @@ Public Class GetWebSourceCode
     ''' <param name="encoding__1">编码</param>
     ''' <returns>The web page's content</returns>
     Function GetHtml(ByVal url As String, ByVal encoding__1 As System.Text.Encoding) As String
-        Dim w As New WebClient()
+        Dim reqHTML As Byte()
+        Using w As New WebClient()
 
-        w.Headers.Add("Accept", "text/html, application/xhtml+xml, */*")
-        w.Headers.Add("Accept-Language", "zh-CN")
-        w.Headers.Add("User-Agent", "Mozilla/5.0 (compatible; MSIE 10.0; Windows NT 6.1; Trident/6.0)")
+            w.Headers.Add("Accept", "text/html, application/xhtml+xml, */*")
+            w.Headers.Add("Accept-Language", "zh-CN")
+            w.Headers.Add("User-Agent", "Mozilla/5.0 (compatible; MSIE 10.0; Windows NT 6.1; Trident/6.0)")
 
-        ' Download the Web resource and save it into a data buffer.
-        Dim reqHTML As Byte() = w.DownloadData(url)
+            ' Download the Web resource and save it into a data buffer.
+            reqHTML = w.DownloadData(url)
+        End Using
 
         ' A given encoding is applied directly to the bytes.
         If encoding__1 IsNot Nothing Then

@@ -34,4 +34,37 @@ Public Class ParserTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ListObjectsReadEachPageAfresh()
+        ' A page with nothing on it gives an empty list; a paged list read again by the same object ends.
+        Desk.Run(Sub(d)
+                     Using pH As New GetAlbumList, gP As New GetPhotoList
+                         pH.GetAlbumListTaipingyang("http://dp.pconline.com.cn/nobody/myphoto.html")
+                         Assert.Empty(pH.strAlbumList)
+                         gP.GetPhotoListTaipingyang("http://dp.pconline.com.cn/photo/list_4007.html")
+                         Assert.Equal(0, gP.nPhotos)
+                         Dim albums As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub()
+                                                                                           pH.GetAlbumListTaipingyang("http://dp.pconline.com.cn/lens/myphoto.html")
+                                                                                           pH.GetAlbumListTaipingyang("http://dp.pconline.com.cn/lens/myphoto.html")
+                                                                                       End Sub)
+                         Dim photos As Threading.Tasks.Task = Threading.Tasks.Task.Run(Sub()
+                                                                                           gP.GetPhotoListAlbum("http://www.douban.com/photos/album/1001/")
+                                                                                           gP.GetPhotoListAlbum("http://www.douban.com/photos/album/1001/")
+                                                                                       End Sub)
+                         Assert.True(Threading.Tasks.Task.WaitAll({albums, photos}, 60000))
+                         Assert.Equal(5, pH.strAlbumList.Length)
+                         Assert.Equal(100, gP.phList.Count)
+                     End Using
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub HuabanUserPageThatFailsIsAnError()
+        Desk.Run(Sub(d)
+                     Using pH As New GetAlbumList
+                         Assert.Throws(Of Exception)(Sub() pH.GetAlbumListHB("http://huaban.com/no/such/"))
+                     End Using
+                 End Sub)
+    End Sub
+
 End Class
