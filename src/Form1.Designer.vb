@@ -43,7 +43,7 @@ Partial Class Form1
         Me.rbStandard = New System.Windows.Forms.RadioButton()
         Me.pbDB = New System.Windows.Forms.PictureBox()
         Me.pbTX = New System.Windows.Forms.PictureBox()
-        Me.pbKKKJ = New System.Windows.Forms.PictureBox()
+        Me.pbQQKJ = New System.Windows.Forms.PictureBox()
         Me.pbXL = New System.Windows.Forms.PictureBox()
         Me.pbRR = New System.Windows.Forms.PictureBox()
         Me.iAlbum = New System.Windows.Forms.Label()
@@ -61,7 +61,7 @@ Partial Class Form1
         Me.Panel1.SuspendLayout()
         CType(Me.pbDB, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbTX, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.pbKKKJ, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pbQQKJ, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbXL, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.pbRR, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage3.SuspendLayout()
@@ -176,7 +176,7 @@ Partial Class Form1
         Me.TabPage1.Controls.Add(Me.Panel1)
         Me.TabPage1.Controls.Add(Me.pbDB)
         Me.TabPage1.Controls.Add(Me.pbTX)
-        Me.TabPage1.Controls.Add(Me.pbKKKJ)
+        Me.TabPage1.Controls.Add(Me.pbQQKJ)
         Me.TabPage1.Controls.Add(Me.pbXL)
         Me.TabPage1.Controls.Add(Me.pbRR)
         Me.TabPage1.Controls.Add(Me.iAlbum)
@@ -277,15 +277,15 @@ Partial Class Form1
         Me.pbTX.TabIndex = 14
         Me.pbTX.TabStop = False
         '
-        'pbKKKJ
+        'pbQQKJ
         '
-        Me.pbKKKJ.Image = CType(resources.GetObject("pbKKKJ.Image"), System.Drawing.Image)
-        Me.pbKKKJ.Location = New System.Drawing.Point(614, 360)
-        Me.pbKKKJ.Name = "pbKKKJ"
-        Me.pbKKKJ.Size = New System.Drawing.Size(23, 23)
-        Me.pbKKKJ.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        Me.pbKKKJ.TabIndex = 13
-        Me.pbKKKJ.TabStop = False
+        Me.pbQQKJ.Image = CType(resources.GetObject("pbQQKJ.Image"), System.Drawing.Image)
+        Me.pbQQKJ.Location = New System.Drawing.Point(614, 360)
+        Me.pbQQKJ.Name = "pbQQKJ"
+        Me.pbQQKJ.Size = New System.Drawing.Size(23, 23)
+        Me.pbQQKJ.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.pbQQKJ.TabIndex = 13
+        Me.pbQQKJ.TabStop = False
         '
         'pbXL
         '
@@ -436,7 +436,7 @@ Partial Class Form1
         Me.Panel1.PerformLayout()
         CType(Me.pbDB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbTX, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.pbKKKJ, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.pbQQKJ, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbXL, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pbRR, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage3.ResumeLayout(False)
@@ -460,7 +460,7 @@ Partial Class Form1
     Friend WithEvents iAlbum As System.Windows.Forms.Label
     Friend WithEvents pbRR As System.Windows.Forms.PictureBox
     Friend WithEvents pbTX As System.Windows.Forms.PictureBox
-    Friend WithEvents pbKKKJ As System.Windows.Forms.PictureBox
+    Friend WithEvents pbQQKJ As System.Windows.Forms.PictureBox
     Friend WithEvents pbXL As System.Windows.Forms.PictureBox
     Friend WithEvents pbDB As System.Windows.Forms.PictureBox
     Friend WithEvents llAbout As System.Windows.Forms.LinkLabel

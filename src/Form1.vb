@@ -1100,16 +1100,16 @@ Public Class Form1
         Me.Cursor = Cursors.Arrow
     End Sub
 
-    Private Sub pbqqkj_Click(sender As System.Object, e As System.EventArgs) Handles pbKKKJ.Click
+    Private Sub pbqqkj_Click(sender As System.Object, e As System.EventArgs) Handles pbQQKJ.Click
         Process.Start("http://sns.qzone.qq.com/cgi-bin/qzshare/cgi_qzshare_onekey?url=http%3A%2F%2Fcommunity.example%2Fgroup%2F100001%2F&title=%E8%B1%86%E7%9A%AE%E5%9B%BE%E7%89%87%E4%B8%8B%E8%BD%BD%E5%99%A8+%23%E5%9B%BE%E7%89%87%E6%89%B9%E9%87%8F%E4%B8%8B%E8%BD%BD%23&pics=&summary=%E8%8A%B1%E7%93%A3%E7%BD%91%E6%89%B9%E9%87%8F%E4%B8%8B%E8%BD%BD%EF%BC%8C%E5%A4%AA%E5%B9%B3%E6%B4%8B%E6%91%84%E5%BD%B1%E9%83%A8%E8%90%BD%E6%89%B9%E9%87%8F%E4%B8%8B%E8%BD%BD%EF%BC%8C%E8%B1%86%E7%93%A3%EF%BC%8C%E7%BD%91%E6%98%93%E6%91%84%E5%BD%B1%E6%89%B9%E9%87%8F%E4%B8%8B%E8%BD%BD")
         Call Link()
     End Sub
 
-    Private Sub pbqqkj_MouseEnter(sender As Object, e As System.EventArgs) Handles pbKKKJ.MouseEnter
+    Private Sub pbqqkj_MouseEnter(sender As Object, e As System.EventArgs) Handles pbQQKJ.MouseEnter
         Me.Cursor = Cursors.Hand
     End Sub
 
-    Private Sub Pbqqkj_MouseLeave(sender As Object, e As System.EventArgs) Handles pbKKKJ.MouseLeave
+    Private Sub Pbqqkj_MouseLeave(sender As Object, e As System.EventArgs) Handles pbQQKJ.MouseLeave
         Me.Cursor = Cursors.Arrow
     End Sub
 
