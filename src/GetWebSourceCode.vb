@@ -19,9 +19,9 @@ Public Class GetWebSourceCode
     ''' 获取源代码（指定编码）
     ''' </summary>
     ''' <param name="url">指定的网址</param>
-    ''' <param name="encoding__1">编码</param>
+    ''' <param name="pageEncoding">编码</param>
     ''' <returns>The web page's content</returns>
-    Function GetHtml(ByVal url As String, ByVal encoding__1 As System.Text.Encoding) As String
+    Function GetHtml(ByVal url As String, ByVal pageEncoding As System.Text.Encoding) As String
         Dim reqHTML As Byte()
         Using w As New WebClient()
 
@@ -34,20 +34,20 @@ Public Class GetWebSourceCode
         End Using
 
         ' A given encoding is applied directly to the bytes.
-        If encoding__1 IsNot Nothing Then
-            Return encoding__1.GetString(reqHTML)
+        If pageEncoding IsNot Nothing Then
+            Return pageEncoding.GetString(reqHTML)
         End If
 
         ' Decoded as UTF-8 first only to read the charset declaration; the bytes are decoded again
         ' when a different encoding is named.
         Dim html As String = Encoding.UTF8.GetString(reqHTML)
 
-        encoding__1 = Me.GetEncoding(html)
+        pageEncoding = Me.GetEncoding(html)
 
-        If encoding__1 Is Nothing OrElse encoding__1 Is System.Text.Encoding.UTF8 Then
+        If pageEncoding Is Nothing OrElse pageEncoding Is System.Text.Encoding.UTF8 Then
             Return html
         Else
-            Return encoding__1.GetString(reqHTML)
+            Return pageEncoding.GetString(reqHTML)
         End If
     End Function
 
