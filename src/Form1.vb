@@ -77,7 +77,7 @@ Public Class Form1
             If strOLD.Contains("#save folder ") And strOLD.Contains("#SaveInOneFolder ") Then
                 For Each line As String In File.ReadLines(strLocation & "\Doupi.ini")
                     If line.Contains("#save folder ") Then
-                        strTotal = strTotal & vbNewLine & "#save folder " & Me.tSavePath.Text.ToString
+                        strTotal = strTotal & vbNewLine & "#save folder " & Me.tSavePath.Text
                     ElseIf line.Contains("#SaveInOneFolder ") Then
                         strTotal = strTotal & vbNewLine & "#SaveInOneFolder " & strSaveOneFolder
                     ElseIf line.Contains("#Activate ") Then
@@ -85,11 +85,11 @@ Public Class Form1
                     End If
                 Next
             ElseIf Not strOLD.Contains("#save folder ") And strOLD.Contains("#SaveInOneFolder ") Then
-                strTotal = File.ReadAllText(strLocation & "\Doupi.ini") & vbNewLine & "#save folder " & Me.tSavePath.Text.ToString
+                strTotal = File.ReadAllText(strLocation & "\Doupi.ini") & vbNewLine & "#save folder " & Me.tSavePath.Text
             ElseIf strOLD.Contains("#save folder ") And Not strOLD.Contains("#SaveInOneFolder ") Then
                 strTotal = File.ReadAllText(strLocation & "\Doupi.ini") & vbNewLine & "#SaveInOneFolder " & strSaveOneFolder
             Else
-                strTotal = File.ReadAllText(strLocation & "\Doupi.ini") & vbNewLine & "#save folder " & Me.tSavePath.Text.ToString & vbNewLine & "#SaveInOneFolder " & strSaveOneFolder
+                strTotal = File.ReadAllText(strLocation & "\Doupi.ini") & vbNewLine & "#save folder " & Me.tSavePath.Text & vbNewLine & "#SaveInOneFolder " & strSaveOneFolder
             End If
 
             FileManage.WriteFile(strLocation & "\Doupi.ini", strTotal)
@@ -182,8 +182,8 @@ Public Class Form1
         Try
 
 
-            If tSavePath.Text.Trim <> String.Empty And Directory.Exists(tSavePath.Text.ToString) Then
-                strSavePath = tSavePath.Text.ToString
+            If tSavePath.Text.Trim <> String.Empty And Directory.Exists(tSavePath.Text) Then
+                strSavePath = tSavePath.Text
             Else
                 strSavePath = "D:"
             End If
@@ -310,37 +310,31 @@ Public Class Form1
                     If bDouban = True Then
                         If rbStandard.Checked = True Then '标准或大图下载策略，用不同的线程数组，不能用两个循环，不然在循环内部不能访问不同的数组（一个索引且只能用数字）
                             For idx As Integer = 1 To nThreadNum
-                                Dim ix As Integer = idx
-                                QueueUserWorkItem(New WaitCallback(AddressOf DownloadP), idx) 'ByVal ix 一定要用循环内的局部变量否则线程取得的都是相同的值
+                                QueueUserWorkItem(New WaitCallback(AddressOf DownloadP), idx) '一定要用循环内的局部变量否则线程取得的都是相同的值
                             Next
                         ElseIf rbBigPhoto.Checked = True Then
                             If bCelOrMusician(linkIndex) = False Then '明星照普通照都能下大图的
                                 For idx As Integer = 1 To nThreadNum
-                                    Dim ix As Integer = idx
                                     QueueUserWorkItem(New WaitCallback(AddressOf DownloadBP), idx)
                                 Next
                             Else
                                 For idx As Integer = 1 To nThreadNum  '下载明星普通照，名人照的主图
-                                    Dim ix As Integer = idx
                                     QueueUserWorkItem(New WaitCallback(AddressOf DownloadRawP), idx)
                                 Next
                             End If
                         End If
                     ElseIf bTaipingyang = True Then
                         For idx As Integer = 1 To nThreadNum  '需要延迟的时间比较长，必须要有
-                            Dim ix As Integer = idx
                             QueueUserWorkItem(New WaitCallback(AddressOf DownloadPTaipingyang), idx)
                             Sleep(50)
                         Next
                     ElseIf b163pp = True Then
                         For idx As Integer = 1 To nThreadNum  '需要延迟的时间比较长，必须要有
-                            Dim ix As Integer = idx
                             QueueUserWorkItem(New WaitCallback(AddressOf DownloadP163pp), idx)
                             Sleep(50)
                         Next
                     ElseIf bHuaban = True Or bHuabanUserAlbum = True Or bHuabanSearch = True Then
                         For idx As Integer = 1 To nThreadNum
-                            Dim ix As Integer = idx
                             QueueUserWorkItem(New WaitCallback(AddressOf DownloadPHuaban), idx)
                         Next
                     End If
