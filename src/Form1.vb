@@ -1036,7 +1036,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles bBrowse.Click
+    Private Sub bBrowse_Click(sender As System.Object, e As System.EventArgs) Handles bBrowse.Click
         FolderBrowserDialog1.ShowDialog()
         tSavePath.Text = FolderBrowserDialog1.SelectedPath
     End Sub
@@ -1182,7 +1182,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub Button1_Click_1(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         strVerison = NetVersionCheck.CheckVersion() '得到本机所有.net版本
         Dialog1.TextBox1.Text = strVerison
         Dialog1.StartPosition = FormStartPosition.CenterParent
