@@ -215,7 +215,7 @@ Public Class Form1
             FileManage.WriteFile(strSavePath & "\下载链接.txt", strList)
 
             For linkIndex As Integer = 0 To strAlbumLink.Count - 1
-                photosFailed.Clear()
+                photosFailed.Clear() '多次下载要全部清空No.1前一次余下的No.2从0起得值到前面去了
                 '开始下载，在label1内报告信息
                 SetText("第" & linkIndex + 1 & "个链接,分析中...")
                 highestPercentageReached = 0
@@ -823,7 +823,6 @@ Public Class Form1
         bHuabanSearch = False
         b163pp = False
         total = 0
-        photosFailed.Clear() '多次下载要全部清空No.1前一次余下的No.2从0起得值到前面去了
 
         If cbOnefolder.Checked = True Then
             bSaveInOneFolder = True
